@@ -196,13 +196,13 @@ Public Class Form1
         If (List_Msg.Text = "") Then
             Exit Sub
         End If
-        ' Only the single character after "[" is read. The handle shown in brackets is then used
-        ' as the index into t_Handle.
+        ' Only the single character after "[" is read: the handle that the card gave for this
+        ' message.
         index = Val(List_Msg.Text.Substring(1, 1))
         If (index > 5 Or index < 0) Then
             Exit Sub
         End If
-        handle = t_Handle(index)
+        handle = index
 
 
         SyncLock Me
@@ -236,7 +236,7 @@ Public Class Form1
         If (index > 5 Or index < 0) Then
             Exit Sub
         End If
-        handle = t_Handle(index)
+        handle = index
         SyncLock Me
             ret = I8120_EnableCyclicTxMsg(Slot, handle)
         End SyncLock
@@ -274,7 +274,7 @@ Public Class Form1
         If (index > 5 Or index < 0) Then
             Exit Sub
         End If
-        handle = t_Handle(index)
+        handle = index
         SyncLock Me
             ret = I8120_DisableCyclicTxMsg(Slot, handle)
         End SyncLock
