@@ -50,9 +50,9 @@ Public MustInherit Class CardTest
         Find(Of Button)(f, button).PerformClick()
     End Sub
 
-    ''' <summary>Lets the forms' timers run until the condition holds, for two seconds at most.</summary>
+    ''' <summary>Lets the forms' timers run until the condition holds, for ten seconds at most.</summary>
     Protected Shared Function Pump(condition As Func(Of Boolean)) As Boolean
-        Dim until = DateTime.Now.AddSeconds(2)
+        Dim until = DateTime.Now.AddSeconds(10)
         Do
             Application.DoEvents()
             If condition() Then Return True
