@@ -215,7 +215,6 @@ static int makeFrame(struct frame *f, uint8_t mode, uint32_t id, uint8_t rtr, ui
 
 int I8120_Init(uint8_t slot)
 {
-    int ret;
     pthread_mutex_lock(&local);
     int ok = openBus();
     lockBus();
@@ -230,8 +229,7 @@ int I8120_Init(uint8_t slot)
         memset(card, 0, sizeof *card);
         card->pid = getpid();
     }
-    owned(slot, &ret);
-    return unlock(ret);
+    return unlock(I8120_NoError);
 }
 
 int I8120_HardwareReset(uint8_t slot)
