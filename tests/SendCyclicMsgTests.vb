@@ -120,6 +120,33 @@ Public Class SendCyclicMsgTests
     End Sub
 
     <Fact>
+    Public Sub APeriodOrCountOutsideUnsigned32BitsIsRefused()
+        Dim f = Opened(Of SendCyclicMsg.Form1)()
+        Find(Of TextBox)(f, "Text_Peri").Text = "-5"
+        Assert.Equal("Periode and Counter must be 0 to 4294967295", ClickForBox(f, "Btn_Add"))
+        Find(Of TextBox)(f, "Text_Peri").Text = "100000"
+        Find(Of TextBox)(f, "Text_Cnt").Text = "4294967296"
+        Assert.Equal("Periode and Counter must be 0 to 4294967295", ClickForBox(f, "Btn_Add"))
+        Find(Of TextBox)(f, "Text_Cnt").Text = "4294967295"
+        Click(f, "Btn_Add")
+        Dim list = Find(Of ListBox)(f, "List_Msg")
+        list.SelectedIndex = 0
+        Click(f, "Btn_Enable")
+        Pump(100)
+        Assert.Equal("[0] 2.0A,ID=7FF,RTR=N,L= 0,Period= 100000,Times: 4294967295,Enable,Cnt:  4294967294", list.Items(0))
+    End Sub
+
+    <Fact>
+    Public Sub ChangingTheSlotDropsTheOldSlotsFrames()
+        Dim f = Opened(Of SendCyclicMsg.Form1)()
+        Add(f, "1", "100", "0")
+        Pick(f, "Combo_Slot", 1)
+        Click(f, "Btn_Init")
+        Assert.Empty(Find(Of ListBox)(f, "List_Msg").Items)
+        Assert.Equal("No cyclic tramsmission message can be enable", ClickForBox(f, "Btn_Enable"))
+    End Sub
+
+    <Fact>
     Public Sub WithNothingAddedTheButtonsSaySo()
         Dim f = Opened(Of SendCyclicMsg.Form1)()
         Assert.Equal("No cyclic tramsmission message can be delete", ClickForBox(f, "Btn_Del"))

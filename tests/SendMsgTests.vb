@@ -21,9 +21,12 @@ Public Class SendMsgTests
         Find(Of TextBox)(f, "Text_Len").Text = "3"
         Find(Of TextBox)(f, "Text_Data").Text = "01 02 03 04 05 06 07 08"
         Click(f, "Btn_Send")
+        Find(Of TextBox)(f, "Text_Len").Text = "2"
+        Find(Of TextBox)(f, "Text_Data").Text = "0A 0B"
+        Click(f, "Btn_Send")
         Find(Of CheckBox)(f, "Check_RTR").CheckState = CheckState.Checked
         Click(f, "Btn_Send")
-        Assert.Equal({"1 1ABCDEF 0 3 01-02-03", "1 1ABCDEF 1 3 "}, Received(1))
+        Assert.Equal({"1 1ABCDEF 0 3 01-02-03", "1 1ABCDEF 0 2 0A-0B", "1 1ABCDEF 1 2 "}, Received(1))
     End Sub
 
     <Fact>

@@ -145,21 +145,23 @@ Public Class Form1
         Dim ByteData(8) As Byte
         Dim t_Id As Long
         Dim t_Len As Byte
+        Dim t_Data As String
 
         t_Id = Val("&H" & Text_ID.Text)
         t_Len = Val(Text_Len.Text)
 
         '解析及設定送出資料
-        ByteData(0) = Val("&H" & Text_Data.Text.Substring(0, 2))
-        ' Offsets 0, 3, 6 … 21 assume two hex digits per byte with one separator between, so the
-        ' text must hold all 23 characters whatever Len says.
-        ByteData(1) = Val("&H" & Text_Data.Text.Substring(3, 2))
-        ByteData(2) = Val("&H" & Text_Data.Text.Substring(6, 2))
-        ByteData(3) = Val("&H" & Text_Data.Text.Substring(9, 2))
-        ByteData(4) = Val("&H" & Text_Data.Text.Substring(12, 2))
-        ByteData(5) = Val("&H" & Text_Data.Text.Substring(15, 2))
-        ByteData(6) = Val("&H" & Text_Data.Text.Substring(18, 2))
-        ByteData(7) = Val("&H" & Text_Data.Text.Substring(21, 2))
+        ' Offsets 0, 3, 6 … 21 assume two hex digits per byte with one separator between. A
+        ' shorter text is padded with spaces to 23 characters, and a missing byte reads as 0.
+        t_Data = Text_Data.Text.PadRight(23)
+        ByteData(0) = Val("&H" & t_Data.Substring(0, 2))
+        ByteData(1) = Val("&H" & t_Data.Substring(3, 2))
+        ByteData(2) = Val("&H" & t_Data.Substring(6, 2))
+        ByteData(3) = Val("&H" & t_Data.Substring(9, 2))
+        ByteData(4) = Val("&H" & t_Data.Substring(12, 2))
+        ByteData(5) = Val("&H" & t_Data.Substring(15, 2))
+        ByteData(6) = Val("&H" & t_Data.Substring(18, 2))
+        ByteData(7) = Val("&H" & t_Data.Substring(21, 2))
 
         'I8120 傳送
         SyncLock Me
@@ -181,9 +183,9 @@ Public Class Form1
         End SyncLock
 
         If ErrCode <> 0 Then
-            MessageBox.Show("I-8120 check is Tx Timeout Err = " & Str(ErrCode))
-            ' Stops polling so the error box is not shown again on every tick.
+            ' Stops polling before the box opens, so the box is not shown again on every tick.
             Timer1.Enabled = False
+            MessageBox.Show("I-8120 check is Tx Timeout Err = " & Str(ErrCode))
             Exit Sub
         End If
 

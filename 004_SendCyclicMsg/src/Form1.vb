@@ -8,10 +8,13 @@ Public Class Form1
         If (Slot <> Combo_Slot.SelectedIndex) Then
             ' All card calls are wrapped in SyncLock Me, so only one call runs at a time.
             SyncLock Me
-                ' The previous slot's card is restored before the switch. The buttons and timer
-                ' are turned off until Init is run on the new slot.
+                ' The previous slot's card is restored before the switch, which drops its cyclic
+                ' messages, so the list and the count are cleared too. The buttons and timer are
+                ' turned off until Init is run on the new slot.
                 I8120_RestoreI8120(Slot)
             End SyncLock
+            List_Msg.Items.Clear()
+            t_CyclicCnt = 0
             Slot = Combo_Slot.SelectedIndex
             Btn_Add.Enabled = False
             Btn_Del.Enabled = False
@@ -142,6 +145,11 @@ Public Class Form1
         Data(5) = Val("&H" + Text_D5.Text)
         Data(6) = Val("&H" + Text_D6.Text)
         Data(7) = Val("&H" + Text_D7.Text)
+        ' The card takes the period and the count as unsigned 32-bit numbers.
+        If (Val(Text_Peri.Text) < 0 Or Val(Text_Peri.Text) > UInt32.MaxValue Or Val(Text_Cnt.Text) < 0 Or Val(Text_Cnt.Text) > UInt32.MaxValue) Then
+            MessageBox.Show("Periode and Counter must be 0 to 4294967295")
+            Exit Sub
+        End If
         ' The period is in 0.1 ms units, so the default 10000 means one second.
         Perio = Val(Text_Peri.Text)
         Cnt = Val(Text_Cnt.Text)
@@ -223,7 +231,7 @@ Public Class Form1
         Dim list_ind As Integer
         Dim ret As Integer
         Dim handle As Byte
-        Dim count As Integer
+        Dim count As Long
         Dim Str_Enable As String
         If (t_CyclicCnt = 0) Then
             MessageBox.Show("No cyclic tramsmission message can be enable")
@@ -311,7 +319,7 @@ Public Class Form1
             Dim dot_ind, Ena_Ind As Integer
             Dim ret As Integer
             Dim RestMsg As UInt32
-            Dim Int_Times As Integer
+            Dim Int_Times As Long
             ' The list text is the only record of each message's state. This loop expects one list
             ' item for each counted message, in the same order, in the format built by Add and
             ' Enable.
