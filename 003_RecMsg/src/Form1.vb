@@ -138,20 +138,20 @@ Public Class Form1
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         Dim RxMsgCount As Integer
         Dim MsgCount As Integer
-        Dim Key As Byte
+        Dim IdLen As Byte
         Dim id As Long
         Dim Time As Long
         Dim ext As Byte
         Dim rtr As Byte
         Dim FrameLen As Byte
         Dim Frame(8) As Byte
-        Dim format As String
+        Dim IdStr As String
         Dim FrameStr As String
         Dim i, ErrCode As Integer
         Dim Status As Byte
         Dim Overflow As Byte
         Dim timeMs As Long
-        Dim timeTmp As Long
+        Dim timeStamp As Long
 
         SyncLock Me
             ErrCode = I8120.I8120_Status(Slot, Status)
@@ -186,10 +186,10 @@ Public Class Form1
                     ErrCode = I8120.I8120_ReceiveWithoutStruct(Slot, ext, id, rtr, FrameLen, Frame, Time, timeMs)
                 End SyncLock
                 If ErrCode <> 0 Then
-                    ' Error 22 sets overflow bit 0 and the loop carries on, and the next frame
-                    ' read cleanly clears it again. Overflow starts at 0 on every tick, so the
-                    ' label only reflects the current tick.
-                    If ErrCode = 22 Then
+                    ' A full buffer (error 22) sets overflow bit 0 and the loop carries on, and
+                    ' the next frame read cleanly clears it again. Overflow starts at 0 on every
+                    ' tick, so the label only reflects the current tick.
+                    If ErrCode = I8120.I8120_SoftBufferIsFull Then
                         Overflow = Overflow Or &H1
                     Else
                         Timer1.Enabled = False
@@ -201,36 +201,36 @@ Public Class Form1
                 Else
                     Overflow = Overflow And &HFE
 
-                    timeTmp = Time
+                    timeStamp = Time
                     ' Time is shifted into the upper 32 bits and timeMs is added below it, so
                     ' Time=1 and timeMs=5 print as 4294967301.
-                    timeTmp = timeTmp * &H100000000
-                    timeTmp = timeTmp + timeMs
+                    timeStamp = timeStamp * &H100000000
+                    timeStamp = timeStamp + timeMs
 
-                    ' Key is the number of hex digits in id and sets the zero padding: id &H1A
-                    ' gives Key 2, which pads to "01A" for 2.0A or "0000001A" for 2.0B. When Key
-                    ' is already at the width, the padding loop does not run.
-                    Key = Hex(id).Length()
+                    ' IdLen is the number of hex digits in id and sets the zero padding: id &H1A
+                    ' gives IdLen 2, which pads to "01A" for 2.0A or "0000001A" for 2.0B. When
+                    ' IdLen is already at the width, the padding loop does not run.
+                    IdLen = Hex(id).Length()
 
-                    format = ""
+                    IdStr = ""
 
                     ' Remote frames carry no data bytes, so only the length is listed.
                     If rtr <> 0 Then
                         If ext <> 0 Then
-                            For i = 1 To 8 - Key
-                                format = format & "0"
+                            For i = 1 To 8 - IdLen
+                                IdStr = IdStr & "0"
                             Next i
-                            format = format & Hex(id)
-                            List_Msg.Items.Add((Strings.Format(LineCnt, "000") & " 2.0B " & format & " Y " & Str(FrameLen) & " " & Str(timeTmp)))
+                            IdStr = IdStr & Hex(id)
+                            List_Msg.Items.Add((Strings.Format(LineCnt, "000") & " 2.0B " & IdStr & " Y " & Str(FrameLen) & " " & Str(timeStamp)))
                         Else
                             ' Eight spaces keep the 3-digit 2.0A identifiers right-aligned with
                             ' the 8-digit 2.0B ones.
-                            format = "        "
-                            For i = 1 To 3 - Key
-                                format = format & "0"
+                            IdStr = "        "
+                            For i = 1 To 3 - IdLen
+                                IdStr = IdStr & "0"
                             Next i
-                            format = format & Hex(id)
-                            List_Msg.Items.Add((Strings.Format(LineCnt, "000") & " 2.0A " & format & " Y " & Str(FrameLen) & " " & Str(timeTmp)))
+                            IdStr = IdStr & Hex(id)
+                            List_Msg.Items.Add((Strings.Format(LineCnt, "000") & " 2.0A " & IdStr & " Y " & Str(FrameLen) & " " & Str(timeStamp)))
                         End If
                     Else
                         ' data bytes in hex
@@ -246,18 +246,18 @@ Public Class Form1
                         Next i
 
                         If ext <> 0 Then
-                            For i = 1 To 8 - Key Step 1
-                                format = format & "0"
+                            For i = 1 To 8 - IdLen
+                                IdStr = IdStr & "0"
                             Next i
-                            format = format & Hex(id)
-                            List_Msg.Items.Add((Strings.Format(LineCnt, "000") & " 2.0B " & format & " N " & Str(FrameLen) & FrameStr & Str(timeTmp)))
+                            IdStr = IdStr & Hex(id)
+                            List_Msg.Items.Add((Strings.Format(LineCnt, "000") & " 2.0B " & IdStr & " N " & Str(FrameLen) & FrameStr & Str(timeStamp)))
                         Else
-                            format = "        "
-                            For i = 1 To 3 - Key
-                                format = format & "0"
+                            IdStr = "        "
+                            For i = 1 To 3 - IdLen
+                                IdStr = IdStr & "0"
                             Next i
-                            format = format & Hex(id)
-                            List_Msg.Items.Add((Strings.Format(LineCnt, "000") & " 2.0A " & format & " N " & Str(FrameLen) & FrameStr & Str(timeTmp)))
+                            IdStr = IdStr & Hex(id)
+                            List_Msg.Items.Add((Strings.Format(LineCnt, "000") & " 2.0A " & IdStr & " N " & Str(FrameLen) & FrameStr & Str(timeStamp)))
                         End If
                     End If
                     ' Selecting the newest item scrolls it into view. This works because LineCnt
