@@ -64,7 +64,7 @@ Public Class Form1
         Timer1.Enabled = True
     End Sub
 
-    Private Sub ID_Bit11_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ID_Bit11.Click
+    Private Sub ID_Bit11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ID_Bit11.Click
         If (ID_Bit11.Checked) Then
             ID_Bit29.Checked = False
             t_Mode = 0
@@ -74,7 +74,7 @@ Public Class Form1
         End If
     End Sub
 
-    Private Sub ID_Bit29_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ID_Bit29.Click
+    Private Sub ID_Bit29_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ID_Bit29.Click
         If (ID_Bit29.Checked) Then
             ID_Bit11.Checked = False
             t_Mode = 1
@@ -82,7 +82,7 @@ Public Class Form1
             Text_ID.Text = "1FFFFFFF"
         End If
     End Sub
-    Private Sub Check_RTR_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Check_RTR.Click
+    Private Sub Check_RTR_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Check_RTR.Click
         If (Check_RTR.Checked) Then
             t_Rtr = 1
         Else
@@ -117,26 +117,26 @@ Public Class Form1
         Dim Data(8) As Byte
         Dim Perio, Cnt As UInt64
         Dim ret As Integer
-        Dim Tmp, Strid, Str_Data As String
-        Dim Temp As Byte
-        Dim varia As Integer
-        Tmp = ""
-        Temp = Len(Text_ID.Text)
+        Dim Str_ID, Str_Head, Str_Data As String
+        Dim ID_Len As Byte
+        Dim i As Integer
+        Str_ID = ""
+        ID_Len = Len(Text_ID.Text)
         If (t_Mode <> 0) Then
             ' The ID is zero-padded to 3 or 8 hex digits so the list shows it at a fixed width.
             ' For example, "7F" in 11-bit mode becomes "07F".
-            For varia = 1 To 8 - Temp
-                Tmp = "0" + Tmp
+            For i = 1 To 8 - ID_Len
+                Str_ID = "0" + Str_ID
             Next
         Else
-            For varia = 1 To 3 - Temp
-                Tmp = "0" + Tmp
+            For i = 1 To 3 - ID_Len
+                Str_ID = "0" + Str_ID
             Next
         End If
-        Tmp = Trim(Tmp + Text_ID.Text)
+        Str_ID = Trim(Str_ID + Text_ID.Text)
         ' The trailing & makes Val read the hex as a Long, so IDs with the top bit set are not
         ' read as negative.
-        ID = Val("&H" + Tmp + "&")
+        ID = Val("&H" + Str_ID + "&")
         Data(0) = Val("&H" + Text_D0.Text)
         Data(1) = Val("&H" + Text_D1.Text)
         Data(2) = Val("&H" + Text_D2.Text)
@@ -156,7 +156,7 @@ Public Class Form1
         SyncLock Me
             ' The card returns the new handle through t_Handle(t_CyclicCnt). Each add fills the
             ' next slot.
-            ret = I8120_AddCyclicTxMsg(Slot, t_Mode, ID, t_Rtr, t_Dlen, Data, CUInt(Perio), CUInt(Cnt), t_Handle(t_CyclicCnt))
+            ret = I8120_AddCyclicTxMsg(Slot, t_Mode, ID, t_Rtr, t_Dlen, Data, Perio, Cnt, t_Handle(t_CyclicCnt))
         End SyncLock
         If (ret) Then
             MessageBox.Show("I-8120 Add Cyclic Messages Err = " + Str(ret))
@@ -166,35 +166,34 @@ Public Class Form1
         Str_Data = ""
         If (t_Rtr) Then
             If (t_Mode <> 0) Then
-                Strid = "[" + Trim(Str(t_Handle(t_CyclicCnt))) + "] 2.0B,ID=" + Tmp + ",RTR=Y,L=" + Str(t_Dlen)
+                Str_Head = "[" + Trim(Str(t_Handle(t_CyclicCnt))) + "] 2.0B,ID=" + Str_ID + ",RTR=Y,L=" + Str(t_Dlen)
             Else
-                Strid = "[" + Trim(Str(t_Handle(t_CyclicCnt))) + "] 2.0A,ID=" + Tmp + ",RTR=Y,L=" + Str(t_Dlen)
+                Str_Head = "[" + Trim(Str(t_Handle(t_CyclicCnt))) + "] 2.0A,ID=" + Str_ID + ",RTR=Y,L=" + Str(t_Dlen)
             End If
         Else
-            For varia = 0 To t_Dlen - 1
+            For i = 0 To t_Dlen - 1
                 ' Bytes under 16 get a leading zero, so 10 shows as "0A".
-                If (Data(varia) > 15) Then
-                    Str_Data = Str_Data + Hex(Data(varia)) + " "
+                If (Data(i) > 15) Then
+                    Str_Data = Str_Data + Hex(Data(i)) + " "
                 Else
-                    Str_Data = Str_Data + "0" + Hex(Data(varia)) + " "
+                    Str_Data = Str_Data + "0" + Hex(Data(i)) + " "
                 End If
             Next
             If (t_Dlen > 0) Then
                 Str_Data = ",Data=" + Str_Data
             End If
             If (t_Mode <> 0) Then
-                Strid = "[" + Trim(Str(t_Handle(t_CyclicCnt))) + "] 2.0B,ID=" + Tmp + ",RTR=N,L=" + Str(t_Dlen)
+                Str_Head = "[" + Trim(Str(t_Handle(t_CyclicCnt))) + "] 2.0B,ID=" + Str_ID + ",RTR=N,L=" + Str(t_Dlen)
             Else
-                Strid = "[" + Trim(Str(t_Handle(t_CyclicCnt))) + "] 2.0A,ID=" + Tmp + ",RTR=N,L=" + Str(t_Dlen)
+                Str_Head = "[" + Trim(Str(t_Handle(t_CyclicCnt))) + "] 2.0A,ID=" + Str_ID + ",RTR=N,L=" + Str(t_Dlen)
             End If
         End If
         ' New messages are listed as "Disable" and do not run until Enable is pressed.
-        List_Msg.Items.Add(Strid + Str_Data + ",Period=" + Str(Perio) + ",Times:" + Str(Cnt) + ",Disable")
+        List_Msg.Items.Add(Str_Head + Str_Data + ",Period=" + Str(Perio) + ",Times:" + Str(Cnt) + ",Disable")
         t_CyclicCnt = t_CyclicCnt + 1
     End Sub
 
     Private Sub Btn_Del_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn_Del.Click
-        Dim index As Byte
         Dim ret As Integer
         Dim handle As Byte
         If (t_CyclicCnt = 0) Then
@@ -206,12 +205,10 @@ Public Class Form1
         End If
         ' Only the single character after "[" is read: the handle that the card gave for this
         ' message.
-        index = Val(List_Msg.Text.Substring(1, 1))
-        If (index > 5 Or index < 0) Then
+        handle = Val(List_Msg.Text.Substring(1, 1))
+        If (handle > 5 Or handle < 0) Then
             Exit Sub
         End If
-        handle = index
-
 
         SyncLock Me
             ret = I8120_DeleteCyclicTxMsg(Slot, handle)
@@ -227,8 +224,6 @@ Public Class Form1
     End Sub
 
     Private Sub Btn_Enable_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn_Enable.Click
-        Dim index As Byte
-        Dim list_ind As Integer
         Dim ret As Integer
         Dim handle As Byte
         Dim count As Long
@@ -240,11 +235,10 @@ Public Class Form1
         If (List_Msg.Text = "") Then
             Exit Sub
         End If
-        index = Val(List_Msg.Text.Substring(1, 1))
-        If (index > 5 Or index < 0) Then
+        handle = Val(List_Msg.Text.Substring(1, 1))
+        If (handle > 5 Or handle < 0) Then
             Exit Sub
         End If
-        handle = index
         SyncLock Me
             ret = I8120_EnableCyclicTxMsg(Slot, handle)
         End SyncLock
@@ -261,13 +255,10 @@ Public Class Form1
         If (count > 0) Then
             Str_Enable = Str_Enable + ",Cnt:" + Str(count)
         End If
-        list_ind = List_Msg.SelectedIndex
-        List_Msg.Items(list_ind) = Str_Enable
+        List_Msg.Items(List_Msg.SelectedIndex) = Str_Enable
     End Sub
 
     Private Sub Btn_Disable_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn_Disable.Click
-        Dim index As Byte
-        Dim list_ind As Integer
         Dim ret As Integer
         Dim handle As Byte
         Dim Str_Dis As String
@@ -278,11 +269,10 @@ Public Class Form1
         If (List_Msg.Text = "") Then
             Exit Sub
         End If
-        index = Val(List_Msg.Text.Substring(1, 1))
-        If (index > 5 Or index < 0) Then
+        handle = Val(List_Msg.Text.Substring(1, 1))
+        If (handle > 5 Or handle < 0) Then
             Exit Sub
         End If
-        handle = index
         SyncLock Me
             ret = I8120_DisableCyclicTxMsg(Slot, handle)
         End SyncLock
@@ -292,8 +282,7 @@ Public Class Form1
         End If
         Str_Dis = List_Msg.Text
         Str_Dis = Str_Dis.Replace("Enable", "Disable")
-        list_ind = List_Msg.SelectedIndex
-        List_Msg.Items(list_ind) = Str_Dis
+        List_Msg.Items(List_Msg.SelectedIndex) = Str_Dis
     End Sub
 
     Private Sub Text_ID_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Text_ID.TextChanged
@@ -316,10 +305,10 @@ Public Class Form1
         For index As Integer = 0 To t_CyclicCnt - 1
             Dim Strenb As String
             Dim handle As Byte
-            Dim dot_ind, Ena_Ind As Integer
+            Dim Times_Ind, Ena_Ind As Integer
             Dim ret As Integer
             Dim RestMsg As UInt32
-            Dim Int_Times As Long
+            Dim Times As Long
             ' The list text is the only record of each message's state. This loop expects one list
             ' item for each counted message, in the same order, in the format built by Add and
             ' Enable.
@@ -328,12 +317,12 @@ Public Class Form1
             If ((handle < 5) And (handle >= 0)) Then
                 Ena_Ind = InStr(Strenb, ",Enable")
                 If (Ena_Ind > 0) Then
-                    dot_ind = InStr(Strenb, "Times:")
+                    Times_Ind = InStr(Strenb, "Times:")
                     ' Val starts one character past "Times:" to skip the space Str puts before a
                     ' number, and stops at the comma that ends the slice. With "Times: 5,Enable"
                     ' it reads 5.
-                    Int_Times = Val(Strenb.Substring(dot_ind + 6, Ena_Ind - (dot_ind + 6)))
-                    If (Int_Times > 0) Then
+                    Times = Val(Strenb.Substring(Times_Ind + 6, Ena_Ind - (Times_Ind + 6)))
+                    If (Times > 0) Then
                         SyncLock Me
                             ret = I8120_CheckCyclicTxRestMsg(Slot, handle, RestMsg)
                         End SyncLock
